@@ -1,0 +1,6 @@
+Namespace NnsTextBox
+    '入力テキストボックス
+    Public Class NnsTextBox
+        Inherits TextBox
+    End Class
+End Namespace
