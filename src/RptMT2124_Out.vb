@@ -1064,6 +1064,7 @@ Public Class RptMT2124_Out
         mdecURKEI_T(13) = CDec(dr("URKEI_13"))
         mdecURKEI_T(14) = CDec(dr("URKEI_14"))
         mdecURKEI_T(15) = CDec(dr("URKEI_15"))
+        mdecURKEI_T(16) = CDec(dr("URKEI_16"))
         mdecURKEI_T(17) = CDec(dr("URKEI_T"))
 
 
