@@ -253,6 +253,10 @@ Public Class mFrmMT2124
 
         '画面定義用
         Call subXml_画面定義_Read()
+        ' A definition that could not be read has already closed the form and released the objects.
+        If mXml画面定義.Xmlタイトル Is Nothing Then
+            Exit Sub
+        End If
 
         With gobjSystm
             'システム情報のクリア
@@ -276,6 +280,10 @@ Public Class mFrmMT2124
         End If
     End Sub
     Private Sub FrmMT2124_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+        ' Under Mono, Shown is raised even after Load has closed the form.
+        If gFrmプリント範囲 Is Nothing Then
+            Exit Sub
+        End If
 
         'プリント範囲選択フォームの設定
         With gFrmプリント範囲

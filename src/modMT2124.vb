@@ -217,7 +217,11 @@ Public Module modMT2124
     End Property
 
     Public Sub Main()
-        Application.Run(New mFrmMT2124)
+        ' The whole program runs inside the start-up form's Shown. Under Mono a disabled form ignores
+        ' Close, and a form closed there does not end Application.Run by itself.
+        Dim frmMain As New mFrmMT2124 With {.Enabled = True}
+        AddHandler frmMain.FormClosed, Sub() Application.ExitThread()
+        Application.Run(frmMain)
     End Sub
 
     ''' <summary>Runs strSQL on cnn with the values as parameters @p0, @p1, … and adds the rows to dtb.</summary>
