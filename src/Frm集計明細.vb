@@ -78,7 +78,7 @@ Public Class Frm集計明細
             End If
         Next
 
-        Dim strSQL As String = "SELECT" & gParaヒント(4).strHinto & String.Join(", ", lstSelect) & " FROM URTZM WHERE 1 = 1" & strWhere
+        Dim strSQL As String = "SELECT " & gParaヒント(4).strHinto & " " & String.Join(", ", lstSelect) & " FROM URTZM WHERE 1 = 1" & strWhere
         If lstGroup.Count > 0 Then
             strSQL = strSQL & " GROUP BY " & String.Join(", ", lstGroup) & " ORDER BY " & String.Join(", ", lstGroup)
         End If

@@ -217,11 +217,11 @@ Public Module modMT2124
     End Property
 
     Public Sub Main()
-        ' The whole program runs inside the start-up form's Shown. Under Mono a disabled form ignores
-        ' Close, and a form closed there does not end Application.Run by itself.
+        ' The whole program runs inside the start-up form's Shown, which Mono raises within Show, and
+        ' a closed form there does not end a message loop; a disabled form would also ignore Close,
+        ' so the form (disabled in its designer) is enabled here.
         Dim frmMain As New mFrmMT2124 With {.Enabled = True}
-        AddHandler frmMain.FormClosed, Sub() Application.ExitThread()
-        Application.Run(frmMain)
+        frmMain.Show()
     End Sub
 
     ''' <summary>Runs strSQL on cnn with the values as parameters @p0, @p1, … and adds the rows to dtb.</summary>
