@@ -1,5 +1,5 @@
 ''' <summary>
-''' Aggregation form. Shown (minimized), it runs one SELECT on the sales table urtzm built from
+''' Aggregation form. Each time it is shown, it runs one SELECT on the sales table urtzm built from
 ''' the parameter slots and closes; the result is gudtOutTable_1. Slots of gPara基本 stand for
 ''' the columns in mstrColumn; a slot with blnWhereFlag adds "column BETWEEN from AND to", a slot
 ''' with intGroup 0 or more is grouped (in intGroup order) and comes out as G + column.
@@ -47,7 +47,8 @@ Public Class Frm集計明細
         Next
     End Sub
 
-    Private Sub Frm集計明細_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    'Load: under Mono a minimized form shown again raises neither VisibleChanged nor Shown
+    Private Sub Frm集計明細_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim lstSelect As New List(Of String)
         Dim lstGroup As New List(Of String)
         Dim strWhere As String = ""
