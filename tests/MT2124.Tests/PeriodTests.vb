@@ -38,4 +38,26 @@ Public Class PeriodTests
         Assert.Equal({20260321, 20270320}, {obj.mintStart年日付, obj.mintEnd年日付})
     End Sub
 
+    <Fact>
+    Public Sub Each_period_option_reads_its_range_from_the_base_date()
+        Dim lstTotal As New List(Of Decimal)
+        Dim lstTitle As New List(Of String)
+        subSales_Set()
+        ' 基準日 2099/01/11（日曜）、週開始 月曜、期首 4、締日 0
+        Run(Sub()
+                For Each rbn As RadioButton In {gFrmプリント範囲.rbn2_1, gFrmプリント範囲.rbn2_2, gFrmプリント範囲.rbn2_3,
+                                                gFrmプリント範囲.rbn2_4, gFrmプリント範囲.rbn2_5, gFrmプリント範囲.rbn2_6}
+                    rbn.Checked = True
+                    gFrmプリント範囲.txt日付From.Text = "2099/01/11"
+                    gFrmプリント範囲.txt日付To.Text = "2099/01/12"
+                    gFrmプリント範囲.subFkey_Press(5)
+                    lstTotal.Add(gdtbMain.Select("TENPO <> 99999").Sum(Function(r) CDec(r("URKEI_T"))))
+                    lstTitle.Add(glstPages(0).First(Function(t) t.Contains("売上表（")))
+                Next
+            End Sub)
+        ' 日次 1/11、週 1/5～1/11、月次 1月、４半期 1～3月、年次 2098/04～2099/03、期間 1/11～1/12
+        Assert.Equal({10000D, 13500D, 15000D, 15700D, 16300D, 11500D}, lstTotal)
+        Assert.Equal({"（日次）", "（週）", "（月次）", "（4半期）", "（年次）", "（期間）"}, lstTitle.Select(Function(t) t.Substring(t.IndexOf("（"))))
+    End Sub
+
 End Class

@@ -102,15 +102,17 @@ Public Module TestProgram
     ''' <summary>
     ''' Test sales in January 2099, apart from the sample data: store 1 staff 101 band 1 (2, 3000)
     ''' and band 16 (1, 500), staff 102 band 1 (3, 9000) and band 2 (1, 1000); store 2 staff 201
-    ''' band 16 (4, 1500).
+    ''' band 16 (4, 1500); outside January store 3: 2098/12/01 staff 303 (1, 600), 2099/02/15 staff
+    ''' 301 (1, 700), 2099/04/01 staff 302 (1, 900).
     ''' </summary>
     Public Sub subSales_Set()
         Using cnn As NpgsqlConnection = fncDB()
-            Using cmd As New NpgsqlCommand("DELETE FROM URTZM WHERE URDATE >= 20990101;" &
+            Using cmd As New NpgsqlCommand("DELETE FROM URTZM WHERE URDATE >= 20981201;" &
                 "INSERT INTO URTZM (URDATE, TENPO, TANTO, TZONE, DBNRI, BUNRI, BUMON, SIIRE, MAKER, CLASS, SYOHN, TOKUI, REPORT, ITAKU, REGI, KOSU, URKEI) VALUES " &
                 "(20990110, 1, 101, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 2, 3000), (20990110, 1, 101, 16, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 500)," &
                 "(20990111, 1, 102, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 2, 3, 9000), (20990111, 1, 102, 2, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 2, 1, 1000)," &
-                "(20990112, 2, 201, 16, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 4, 1500)", cnn)
+                "(20990112, 2, 201, 16, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 4, 1500), (20981201, 3, 303, 5, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 600)," &
+                "(20990215, 3, 301, 5, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 700), (20990401, 3, 302, 5, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 900)", cnn)
                 cmd.ExecuteNonQuery()
             End Using
         End Using
