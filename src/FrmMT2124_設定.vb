@@ -1,5 +1,3 @@
-Imports System.Xml.Serialization
-
 ''' <summary>
 ''' Report settings (Shift+F5): the printer. OK stores the name in gstrPrinterNm and in
 ''' Xmlプリンター of the screen definition file; Cancel leaves both.

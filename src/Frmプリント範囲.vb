@@ -1,5 +1,3 @@
-Imports System.Globalization
-
 ''' <summary>
 ''' Range screen. Lays out the items, check boxes and radio buttons from the screen definition
 ''' arrays the main form hands in, checks the input, and raises Frmプリント範囲_Out with the

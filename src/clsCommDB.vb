@@ -1,5 +1,3 @@
-Imports System.Xml.Serialization
-
 ''' <summary>
 ''' Common class: the settings file INI\初期設定.xml, the database connection, the system date,
 ''' messages, and the save dialog and line writer used for the CSV and PDF files.

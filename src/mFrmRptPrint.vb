@@ -1,5 +1,3 @@
-Imports DataDynamics.ActiveReports
-
 ''' <summary>
 ''' Runs RptMT2124_Out on gdtbMain: gintPrintType 1 shows it in the viewer, 2 prints it to
 ''' gstrPrinterNm, 3 writes it as PDF to gobjCommDB.mstrCSV_Write_File_Name.
@@ -21,11 +19,11 @@ Public Class mFrmRptPrint
         mrpt.Run()
         Select Case gintPrintType
             Case 1
-                Me.Controls.Add(New Viewer.Viewer With {.Dock = DockStyle.Fill, .Document = mrpt.Document})
+                Me.Controls.Add(New DataDynamics.ActiveReports.Viewer.Viewer With {.Dock = DockStyle.Fill, .Document = mrpt.Document})
             Case 2
                 mrpt.Document.Print(gstrPrinterNm)
             Case 3
-                Call New Export.Pdf.PdfExport().Export(mrpt.Document, gobjCommDB.mstrCSV_Write_File_Name)
+                Call New DataDynamics.ActiveReports.Export.Pdf.PdfExport().Export(mrpt.Document, gobjCommDB.mstrCSV_Write_File_Name)
         End Select
     End Sub
 
