@@ -534,7 +534,9 @@ Public Class RptMT2124_Out
             With gFrmプリント範囲
                 Select Case i
                     Case 1
-                        If .gudt項目Data(i).mintFlag = 1 Then
+                        ' A store picked from the list (flag 10, 11) keeps its slot too, so the
+                        ' slots of the items after it stay where their mintIndex reads them.
+                        If .gudt項目Data(i).mintFlag <> 0 Then
 
                             intCount += 1
 

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Runs MT2124 in this process through its start, Main, runs the test's
 ''' steps once the range screen is shown, then presses F1. A timer answers what the program opens:
@@ -16,6 +14,7 @@ Public Module TestProgram
     Public gblnSaveCancel As Boolean
     Public gstrInput As String
     Public gstrPrinter As String
+    Public glstTenpoCheck As New List(Of Integer)
 
     Public Sub Run(ByVal steps As Action)
         Dim exStep As Exception = Nothing
@@ -78,6 +77,11 @@ Public Module TestProgram
                     frm設定.txtプリンター.Text = gstrPrinter
                     frm設定.btnOK.PerformClick()
                 End If
+            ElseIf TypeOf frm Is Frm店舗選択 Then
+                For Each intI As Integer In glstTenpoCheck
+                    frm.Controls.OfType(Of CheckedListBox).First.SetItemChecked(intI, True)
+                Next
+                frm.AcceptButton.PerformClick()
             ElseIf frm.Text = "担当者" Then
                 frm.Controls.OfType(Of TextBox).First.Text = gstrInput
                 frm.AcceptButton.PerformClick()
