@@ -1,9 +1,6 @@
 ' Plain stand-in for the DataDynamics.ActiveReports report engine (which cannot be had here).
 ' ActiveReport: loads a layout, runs an unbound report (DataInitialize, then FetchData per row
 ' until EOF) and lays the formatted sections out on pages of a Document.
-Imports System.Globalization
-Imports System.IO
-Imports System.Xml
 Imports Row = System.Collections.Generic.Dictionary(Of String, Object)
 
 Namespace DataDynamics.ActiveReports

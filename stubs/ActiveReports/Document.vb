@@ -1,10 +1,6 @@
 ' Plain stand-in for the DataDynamics.ActiveReports report engine (which cannot be had here).
 ' Document: the laid-out pages of a run, their rendering to bitmaps, and Print. The printer is
 ' a device, so Print writes each page as a PNG file to <program folder>/PRINTER/<printer name>/.
-Imports System.Drawing.Drawing2D
-Imports System.Drawing.Imaging
-Imports System.Drawing.Text
-Imports System.IO
 
 Namespace DataDynamics.ActiveReports.Document
 

@@ -1,10 +1,6 @@
 ' Plain stand-in for the DataDynamics.ActiveReports report engine (which cannot be had here).
 ' PdfExport: writes a minimal PDF, one page per report page, each page its rendered image
 ' embedded as a JPEG (DCTDecode) image XObject.
-Imports System.Drawing.Imaging
-Imports System.Globalization
-Imports System.IO
-Imports System.Text
 
 Namespace DataDynamics.ActiveReports.Export.Pdf
 
