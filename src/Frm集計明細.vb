@@ -47,7 +47,7 @@ Public Class Frm集計明細
         Next
     End Sub
 
-    'Load: under Mono a minimized form shown again raises neither VisibleChanged nor Shown
+    'Load is raised on every ShowDialog; under Mono a minimized form shown again raises no Shown
     Private Sub Frm集計明細_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim lstSelect As New List(Of String)
         Dim lstGroup As New List(Of String)

@@ -49,18 +49,6 @@ Namespace DataDynamics.ActiveReports.Viewer
         End Property
 
         ''' <summary>0-based index of the page shown.</summary>
-        Public ReadOnly Property CurrentPageIndex As Integer
-            Get
-                Return mIndex
-            End Get
-        End Property
-
-        Public ReadOnly Property PageInfoText As String
-            Get
-                Return mInfo.Text
-            End Get
-        End Property
-
         Public Sub ShowPage(index As Integer)
             Dim count = If(mDoc Is Nothing, 0, mDoc.Pages.Count)
             Dim old = mPic.Image
