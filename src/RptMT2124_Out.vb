@@ -526,24 +526,17 @@ Public Class RptMT2124_Out
         ' shading counter used by Detail_Format.
         Dim i As Integer
         Dim j As Integer
-        Dim udtFromToData(0) As FromToData
+        Dim udtFromToData(15) As FromToData
 
-        ' Items 1 to 15 are checked in fixed order, so the collected pairs follow item number
-        ' order.
+        ' Each flagged item's pair goes to the slot of its mintIndex, where the label loop below
+        ' reads it.
         For i = 1 To 15
             With gFrmプリント範囲
                 Select Case i
                     Case 1
-                        ' A store picked from the list (flag 10, 11) keeps its slot too, so the
-                        ' slots of the items after it stay where their mintIndex reads them.
-                        If .gudt項目Data(i).mintFlag <> 0 Then
+                        If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ' The pairs are packed. The n-th flagged item goes to index n whatever
-                            ' its item number, and index 0 stays empty. For example, if only items
-                            ' 1 and 3 are flagged, item 3's range sits at index 2.
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txt店舗From.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txt店舗To.Text
@@ -551,9 +544,7 @@ Public Class RptMT2124_Out
                     Case 2
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txt年月From.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txt年月To.Text
@@ -561,9 +552,7 @@ Public Class RptMT2124_Out
                     Case 3
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txt日付From.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txt日付To.Text
@@ -571,9 +560,7 @@ Public Class RptMT2124_Out
                     Case 4
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txt大分類From.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txt大分類To.Text
@@ -581,9 +568,7 @@ Public Class RptMT2124_Out
                     Case 5
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txt分類From.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txt分類To.Text
@@ -591,9 +576,7 @@ Public Class RptMT2124_Out
                     Case 6
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txt部門From.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txt部門To.Text
@@ -601,9 +584,7 @@ Public Class RptMT2124_Out
                     Case 7
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txt仕入先From.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txt仕入先To.Text
@@ -611,9 +592,7 @@ Public Class RptMT2124_Out
                     Case 8
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txtメーカーFrom.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txtメーカーTo.Text
@@ -621,9 +600,7 @@ Public Class RptMT2124_Out
                     Case 9
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txt商品From.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txt商品To.Text
@@ -631,9 +608,7 @@ Public Class RptMT2124_Out
                     Case 10
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txt得意先From.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txt得意先To.Text
@@ -641,9 +616,7 @@ Public Class RptMT2124_Out
                     Case 11
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txt担当者From.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txt担当者To.Text
@@ -651,9 +624,7 @@ Public Class RptMT2124_Out
                     Case 12
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txtクラスFrom.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txtクラスTo.Text
@@ -661,9 +632,7 @@ Public Class RptMT2124_Out
                     Case 13
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txt委託From.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txt委託To.Text
@@ -671,9 +640,7 @@ Public Class RptMT2124_Out
                     Case 14
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txtレポートFrom.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txtレポートTo.Text
@@ -681,9 +648,7 @@ Public Class RptMT2124_Out
                     Case 15
                         If .gudt項目Data(i).mintFlag = 1 Then
 
-                            intCount += 1
-
-                            ReDim Preserve udtFromToData(intCount)
+                            intCount = .gudt項目Data(i).mintIndex
 
                             udtFromToData(intCount).strFrom = gFrmプリント範囲.txtレジFrom.Text
                             udtFromToData(intCount).strTo = gFrmプリント範囲.txtレジTo.Text

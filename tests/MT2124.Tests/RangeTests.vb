@@ -72,11 +72,7 @@ Public Class RangeTests
 
     <Fact>
     Public Sub With_store_flag_10_the_stores_ticked_in_the_pick_list_feed_the_staff_list()
-        File.Delete(gstrDefFile)
-        Run(Sub()
-            End Sub)
-        Dim strDef As String = File.ReadAllText(gstrDefFile, Encoding.GetEncoding("Shift_JIS"))
-        File.WriteAllText(gstrDefFile, Text.RegularExpressions.Regex.Replace(strDef, "(<Xml店舗>[^,]*,[^,]*,)0001", "${1}0010"), Encoding.GetEncoding("Shift_JIS"))
+        subDef_Flag("Xml店舗", "0010")
         subSales_Set()
         Try
             glstTenpoCheck = {2}.ToList

@@ -89,6 +89,15 @@ Public Module TestProgram
         Next
     End Sub
 
+    '画面定義ファイルを既定で作り直し、項目strTagのフラグをstrFlagにする
+    Public Sub subDef_Flag(ByVal strTag As String, ByVal strFlag As String)
+        File.Delete(gstrDefFile)
+        Run(Sub()
+            End Sub)
+        Dim strDef As String = File.ReadAllText(gstrDefFile, Encoding.GetEncoding("Shift_JIS"))
+        File.WriteAllText(gstrDefFile, Text.RegularExpressions.Regex.Replace(strDef, "(<" & strTag & ">[^,]*,[^,]*,)0001", "${1}" & strFlag), Encoding.GetEncoding("Shift_JIS"))
+    End Sub
+
     '期間指定で日付From～To
     Public Sub sub期間(ByVal strFrom As String, ByVal strTo As String)
         gFrmプリント範囲.rbn2_6.Checked = True
