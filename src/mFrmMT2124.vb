@@ -1022,6 +1022,7 @@ Public Class mFrmMT2124
         ' Each named band adds four columns after these four fixed ones. Example: three bands give
         ' 4 + 12 = 16 fields, each followed by a comma.
         strSpc = "店舗,店舗名称,担当者,担当者名称,"
+        mintTime_CO = 0
         For Flag = 1 To 16
             strItemNm = fnc時間帯取得(Flag)
             ' Columns stop at the first band with no name. mintTime_CO then holds the last band
@@ -1961,6 +1962,7 @@ Public Class mFrmMT2124
             Case C_F設定
                 subForm = New FrmMT2124_設定         'フォーム設定
                 subForm.ShowDialog()
+                subForm.Dispose()
                 subForm = Nothing        'フォーム設定
                 gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F終了)
 
@@ -1979,6 +1981,7 @@ Public Class mFrmMT2124
                     If mdecRec_Cnt > 0 Then
                         gintPrintType = 1
                         FrmRptView.ShowDialog()
+                        FrmRptView.Dispose()
                         FrmRptView = Nothing
                     End If
                 End If
@@ -1997,6 +2000,7 @@ Public Class mFrmMT2124
                         gFrmプリント範囲.CntFP.Refresh()
                         gintPrintType = 2
                         FrmRptView.ShowDialog()
+                        FrmRptView.Dispose()
                         FrmRptView = Nothing
 
                         With gobjCommDB
@@ -2029,6 +2033,7 @@ Public Class mFrmMT2124
                         If intRtn = 0 Then
                             gintPrintType = 3
                             FrmRptView.ShowDialog()
+                            FrmRptView.Dispose()
                             FrmRptView = Nothing
                         End If
                     Else
