@@ -594,11 +594,11 @@ Public Class mFrmMT2124
 
         'メーカー
         strData = Split(mXml画面定義.Xmlメーカー, ",")
-        Call sub各項目定義変換処理(strData, 8)  'C_メーカー
+        Call sub各項目定義変換処理(strData, C_メーカー)
 
         '商品
         strData = Split(mXml画面定義.Xml商品, ",")
-        Call sub各項目定義変換処理(strData, 9)  'C_商品
+        Call sub各項目定義変換処理(strData, C_商品)
 
         '得意先
         strData = Split(mXml画面定義.Xml得意先, ",")
@@ -610,11 +610,11 @@ Public Class mFrmMT2124
 
         'クラス
         strData = Split(mXml画面定義.Xmlクラス, ",")
-        Call sub各項目定義変換処理(strData, 12) 'C_クラス
+        Call sub各項目定義変換処理(strData, C_クラス)
 
         '委託
         strData = Split(mXml画面定義.Xml委託, ",")
-        Call sub各項目定義変換処理(strData, 13) 'C_委託
+        Call sub各項目定義変換処理(strData, C_委託)
 
         'レポート
         strData = Split(mXml画面定義.Xmlレポート, ",")
@@ -628,19 +628,19 @@ Public Class mFrmMT2124
         'チェックボックス
         'プリント店舗
         strData = Split(mXml画面定義.Xmlチェック1, ",")
-        Call subチェックボックス定義変換処理(strData, 1)   'C_チェック1
+        Call subチェックボックス定義変換処理(strData, C_チェック1)
 
         strData = Split(mXml画面定義.Xmlチェック2, ",")
-        Call subチェックボックス定義変換処理(strData, 2)   'C_チェック2
+        Call subチェックボックス定義変換処理(strData, C_チェック2)
         '------------------------------------------------------------------------------------------
         'ラジオボタン
         'プリント明細
         strData = Split(mXml画面定義.Xmlラジオ1, ",")
-        Call subラジオボックス定義変換処理(strData, 1)  'C_ラジオ1
+        Call subラジオボックス定義変換処理(strData, C_ラジオ1)
 
         '期間指定
         strData = Split(mXml画面定義.Xmlラジオ2, ",")
-        Call subラジオボックス定義変換処理(strData, 2)  'C_ラジオ2
+        Call subラジオボックス定義変換処理(strData, C_ラジオ2)
         '------------------------------------------------------------------------------------------
         '帳票ヘッダー情報の設定
         strData = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
@@ -695,8 +695,7 @@ Public Class mFrmMT2124
     '画面項目定義ファイル　項目用 
     '------------------------------------------------------------
     Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-        ' Needs at least 31 comma fields. Positions 10, 11, 14, 15 and 17 come from the constants
-        ' C_得意先, C_担当者, C_レポート, C_レジ and C_F設定 by value only.
+        ' Needs at least 31 comma fields.
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm1 = strData(1)
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm2 = strData(2)
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm3 = strData(3)
@@ -707,15 +706,15 @@ Public Class mFrmMT2124
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm7 = strData(7)
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm8 = strData(8)
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm9 = strData(9)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm10 = strData(C_得意先)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm10 = strData(10)
 
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm11 = strData(C_担当者)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm11 = strData(11)
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm12 = strData(12)
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm13 = strData(13)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm14 = strData(C_レポート)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm15 = strData(C_レジ)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm14 = strData(14)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm15 = strData(15)
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm16 = strData(16)
-        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm17 = strData(C_F設定)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm17 = strData(17)
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm18 = strData(18)
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm19 = strData(19)
         gudt帳票ヘッダー項目Data(intI).mstrHeaderNm20 = strData(20)
@@ -749,16 +748,16 @@ Public Class mFrmMT2124
         gudtチェックボックス項目Data(intI).mblnchkNm1Flag = CBool(strData(7))
         gudtチェックボックス項目Data(intI).mintchkNm1_X = CInt(strData(8))
         gudtチェックボックス項目Data(intI).mintchkNm1_Y = CInt(strData(9))
-        gudtチェックボックス項目Data(intI).mstrchkNm1 = strData(C_得意先)
+        gudtチェックボックス項目Data(intI).mstrchkNm1 = strData(10)
 
-        gudtチェックボックス項目Data(intI).mblnchkNm2Flag = CBool(strData(C_担当者))
+        gudtチェックボックス項目Data(intI).mblnchkNm2Flag = CBool(strData(11))
         gudtチェックボックス項目Data(intI).mintchkNm2_X = CInt(strData(12))
         gudtチェックボックス項目Data(intI).mintchkNm2_Y = CInt(strData(13))
-        gudtチェックボックス項目Data(intI).mstrchkNm2 = strData(C_レポート)
+        gudtチェックボックス項目Data(intI).mstrchkNm2 = strData(14)
 
-        gudtチェックボックス項目Data(intI).mblnchkNm3Flag = CBool(strData(C_レジ))
+        gudtチェックボックス項目Data(intI).mblnchkNm3Flag = CBool(strData(15))
         gudtチェックボックス項目Data(intI).mintchkNm3_X = CInt(strData(16))
-        gudtチェックボックス項目Data(intI).mintchkNm3_Y = CInt(strData(C_F設定))
+        gudtチェックボックス項目Data(intI).mintchkNm3_Y = CInt(strData(17))
         gudtチェックボックス項目Data(intI).mstrchkNm3 = strData(18)
 
         gudtチェックボックス項目Data(intI).mblnchkNm4Flag = CBool(strData(19))
@@ -795,16 +794,16 @@ Public Class mFrmMT2124
         gudtラジオボックス項目Data(intI).mblnchkNm1Flag = CBool(strData(7))
         gudtラジオボックス項目Data(intI).mintchkNm1_X = CInt(strData(8))
         gudtラジオボックス項目Data(intI).mintchkNm1_Y = CInt(strData(9))
-        gudtラジオボックス項目Data(intI).mstrchkNm1 = strData(C_得意先)
+        gudtラジオボックス項目Data(intI).mstrchkNm1 = strData(10)
 
-        gudtラジオボックス項目Data(intI).mblnchkNm2Flag = CBool(strData(C_担当者))
+        gudtラジオボックス項目Data(intI).mblnchkNm2Flag = CBool(strData(11))
         gudtラジオボックス項目Data(intI).mintchkNm2_X = CInt(strData(12))
         gudtラジオボックス項目Data(intI).mintchkNm2_Y = CInt(strData(13))
-        gudtラジオボックス項目Data(intI).mstrchkNm2 = strData(C_レポート)
+        gudtラジオボックス項目Data(intI).mstrchkNm2 = strData(14)
 
-        gudtラジオボックス項目Data(intI).mblnchkNm3Flag = CBool(strData(C_レジ))
+        gudtラジオボックス項目Data(intI).mblnchkNm3Flag = CBool(strData(15))
         gudtラジオボックス項目Data(intI).mintchkNm3_X = CInt(strData(16))
-        gudtラジオボックス項目Data(intI).mintchkNm3_Y = CInt(strData(C_F設定))
+        gudtラジオボックス項目Data(intI).mintchkNm3_Y = CInt(strData(17))
         gudtラジオボックス項目Data(intI).mstrchkNm3 = strData(18)
 
         gudtラジオボックス項目Data(intI).mblnchkNm4Flag = CBool(strData(19))
@@ -841,15 +840,15 @@ Public Class mFrmMT2124
         gudt項目Data(intI).mintTabStop = CInt(strData(7))
         gudt項目Data(intI).mintHome = CInt(strData(8))
         gudt項目Data(intI).mintOrder = CInt(strData(9))
-        gudt項目Data(intI).mintNoteFlag = CInt(strData(C_得意先))
-        gudt項目Data(intI).mstrNoteContents = strData(C_担当者)
+        gudt項目Data(intI).mintNoteFlag = CInt(strData(10))
+        gudt項目Data(intI).mstrNoteContents = strData(11)
 
         gudt項目Data(intI).mintToTxtFlag = CInt(strData(12))
         gudt項目Data(intI).mlngInitFrom = CLng(strData(13))
         gudt項目Data(intI).mlngInitTo = CLng(strData(14))
         gudt項目Data(intI).mintNnsMaxByte = CInt(strData(15))
         gudt項目Data(intI).mintCopyFlag = CInt(strData(16))
-        gudt項目Data(intI).mstrMemo1 = strData(C_F設定)
+        gudt項目Data(intI).mstrMemo1 = strData(17)
         gudt項目Data(intI).mstrMemo2 = strData(18)
 
     End Sub
