@@ -384,7 +384,7 @@ Public Class mFrmMT2124
             For intI = 1 To 24
                 .Fkey(intI) = .CntFP.mcntFPintF_FUNC(intI)
             Next intI
-            .CntFP.cntsubFP_Disp(C_F終了)
+            .CntFP.cntsubFP_Disp(1)
             .mblnChk_Cancel = False
 
             'Fキー制御のフォームへの設定
@@ -860,8 +860,8 @@ Public Class mFrmMT2124
         With gFrmプリント範囲
             sub集計明細_共通項目作成()
 
-            .CntFP.mcntFPintPbar(C_バラ) = 2
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 2
+            .CntFP.cntsubFP_Disp(6)
 
             With gFrm集計明細
                 ' Set after the common setup, so these are the last values written to the date
@@ -875,8 +875,8 @@ Public Class mFrmMT2124
                 mdecRec_Cnt = mdecRec_Cnt + .gudtOutTable_1.Rows.Count  '総件数
             End With
             Call subdtbData_To_dtbMain_Syori()
-            .CntFP.mcntFPintPbar(C_バラ) = 3
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 3
+            .CntFP.cntsubFP_Disp(6)
         End With
     End Sub
 
@@ -897,7 +897,7 @@ Public Class mFrmMT2124
                 gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
             End If
         End With
-        gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+        gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
         gobjCommDB.mstrCSV_Write_Title = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "ＣＳＶ書出し"        'CSV書き込みタイトル
 
         ' When the setting is 1, the CSV dialog starts in the last folder used; otherwise it
@@ -928,7 +928,7 @@ Public Class mFrmMT2124
                                 gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                             End If
                         End With
-                        gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                        gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                         ' The last CSV folder is remembered only after the title, header and every
                         ' row are written. FormClosed stores it in the settings.
                         gstrIniCSV_WRITE_PATHLast = gobjCommDB.mstrCSV_Write_Path  'CSV書き込み最後
@@ -941,21 +941,21 @@ Public Class mFrmMT2124
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
             Case 2                  '前指定のファイル無し
                 With gobjCommDB
                     If .FncGET_MSG(22, 22) = True Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
             Case Else               'エラー処理
                 With gobjCommDB
                     If .FncGET_MSG(20, 20) = True Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
         End Select
 
     End Sub
@@ -1058,9 +1058,9 @@ Public Class mFrmMT2124
         intCol_TTL = gdtbMain.Columns.Count
         intCOUNT = 0
 
-        ' Progress maximum is the row count; C_バラ carries the current row number.
-        gFrmプリント範囲.CntFP.mcntFPintPbar(C_基本) = gdtbMain.Rows.Count
-        gFrmプリント範囲.CntFP.mcntFPintPbar(C_バラ) = intCOUNT
+        ' Progress maximum is the row count; slot 1 carries the current row number.
+        gFrmプリント範囲.CntFP.mcntFPintPbar(0) = gdtbMain.Rows.Count
+        gFrmプリント範囲.CntFP.mcntFPintPbar(1) = intCOUNT
 
         ' Returns True when every row is written, including when gdtbMain has no rows. It returns
         ' False at the first row whose write fails.
@@ -1071,8 +1071,8 @@ Public Class mFrmMT2124
             intCOUNT = intCOUNT + 1
 
             'カウント表示
-            gFrmプリント範囲.CntFP.mcntFPintPbar(C_バラ) = intCOUNT
-            gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F即印刷)
+            gFrmプリント範囲.CntFP.mcntFPintPbar(1) = intCOUNT
+            gFrmプリント範囲.CntFP.cntsubFP_Disp(6)
 
             '書込データ作成
             strSpc = ""
@@ -1931,10 +1931,10 @@ Public Class mFrmMT2124
         Dim intRtn As Integer 'PDF
         Dim subForm As FrmMT2124_設定
         With gFrmプリント範囲
-            .CntFP.mcntFPintPbar(C_バラ) = 0
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 0
+            .CntFP.cntsubFP_Disp(6)
             .CntFP.mcntFPstrMsg = ""
-            .CntFP.cntsubFP_Disp(C_F印刷)
+            .CntFP.cntsubFP_Disp(5)
 
             ' Stays 0 if no period option is checked. In that case no period routine runs, the row
             ' count stays 0, and the CSV title line gets no text.
@@ -1963,7 +1963,7 @@ Public Class mFrmMT2124
                 subForm.ShowDialog()
                 subForm.Dispose()
                 subForm = Nothing        'フォーム設定
-                gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F終了)
+                gFrmプリント範囲.CntFP.cntsubFP_Disp(1)
 
             Case C_F終了
                 ' Copied back so FormClosed saves the staff code last used on the range form.
@@ -1995,7 +1995,7 @@ Public Class mFrmMT2124
                                 gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1 '「プリント終了処理します・・・・」
                             End If
                         End With
-                        gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                        gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                         gFrmプリント範囲.CntFP.Refresh()
                         gintPrintType = 2
                         FrmRptView.ShowDialog()
@@ -2007,7 +2007,7 @@ Public Class mFrmMT2124
                                 gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1 ' 「プリント終了処理をしました。」
                             End If
                         End With
-                        gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                        gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                         gFrmプリント範囲.CntFP.Refresh()
                     End If
                 End If
@@ -2023,7 +2023,7 @@ Public Class mFrmMT2124
                                 gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1 ' 「PDFファイル書込み中・・・・・」
                             End If
                         End With
-                        gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                        gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
                         intRtn = subPDFFile_Out()
 
@@ -2039,7 +2039,7 @@ Public Class mFrmMT2124
                         With gobjCommDB
                             gFrmプリント範囲.CntFP.mcntFPstrMsg = "" 'プリントファイルが０件です
                         End With
-                        gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                        gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                     End If
                 End If
 
@@ -2055,7 +2055,7 @@ Public Class mFrmMT2124
 
                     Else
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = "" 'プリントファイルが０件です
-                        gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                        gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                     End If
                 End If
         End Select
@@ -2077,7 +2077,7 @@ Public Class mFrmMT2124
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                .CntFP.cntsubFP_Disp(C_F印刷)
+                .CntFP.cntsubFP_Disp(5)
                 blnRet = False
                 Return blnRet
 
@@ -2089,7 +2089,7 @@ Public Class mFrmMT2124
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                .CntFP.cntsubFP_Disp(C_F印刷)
+                .CntFP.cntsubFP_Disp(5)
                 blnRet = False
                 Return blnRet
             End If
@@ -2106,8 +2106,8 @@ Public Class mFrmMT2124
         With gFrmプリント範囲
             sub集計明細_共通項目作成()
 
-            .CntFP.mcntFPintPbar(C_バラ) = 2
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 2
+            .CntFP.cntsubFP_Disp(6)
 
             With gFrm集計明細
                 .gPara基本(1).lngFrom = gobj日付管理.mintStart年日付
@@ -2117,8 +2117,8 @@ Public Class mFrmMT2124
                 mdecRec_Cnt = mdecRec_Cnt + .gudtOutTable_1.Rows.Count  '総件数
             End With
             Call subdtbData_To_dtbMain_Syori()
-            .CntFP.mcntFPintPbar(C_バラ) = 3
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 3
+            .CntFP.cntsubFP_Disp(6)
         End With
     End Sub
 
@@ -2129,8 +2129,8 @@ Public Class mFrmMT2124
         With gFrmプリント範囲
             sub集計明細_共通項目作成()
 
-            .CntFP.mcntFPintPbar(C_バラ) = 2
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 2
+            .CntFP.cntsubFP_Disp(6)
 
             With gFrm集計明細
                 ' The daily report uses the From date as both bounds, so exactly one day is read.
@@ -2140,8 +2140,8 @@ Public Class mFrmMT2124
                 mdecRec_Cnt = mdecRec_Cnt + .gudtOutTable_1.Rows.Count  '総件数
             End With
             Call subdtbData_To_dtbMain_Syori()
-            .CntFP.mcntFPintPbar(C_バラ) = 3
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 3
+            .CntFP.cntsubFP_Disp(6)
 
         End With
     End Sub
@@ -2326,8 +2326,8 @@ Public Class mFrmMT2124
         With gFrmプリント範囲
             sub集計明細_共通項目作成()
 
-            .CntFP.mcntFPintPbar(C_バラ) = 2
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 2
+            .CntFP.cntsubFP_Disp(6)
 
             With gFrm集計明細
                 '      検索用
@@ -2338,8 +2338,8 @@ Public Class mFrmMT2124
                 mdecRec_Cnt = mdecRec_Cnt + .gudtOutTable_1.Rows.Count  '総件数
             End With
             Call subdtbData_To_dtbMain_Syori()
-            .CntFP.mcntFPintPbar(C_バラ) = 3
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 3
+            .CntFP.cntsubFP_Disp(6)
 
         End With
 
@@ -2353,8 +2353,8 @@ Public Class mFrmMT2124
         With gFrmプリント範囲
             sub集計明細_共通項目作成()
 
-            .CntFP.mcntFPintPbar(C_バラ) = 2
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 2
+            .CntFP.cntsubFP_Disp(6)
 
             With gFrm集計明細
                 ' The free period uses both date boxes; the slashes are removed before conversion.
@@ -2364,8 +2364,8 @@ Public Class mFrmMT2124
                 mdecRec_Cnt = mdecRec_Cnt + .gudtOutTable_1.Rows.Count  '総件数
             End With
             Call subdtbData_To_dtbMain_Syori()
-            .CntFP.mcntFPintPbar(C_バラ) = 3
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 3
+            .CntFP.cntsubFP_Disp(6)
 
         End With
 
@@ -2379,8 +2379,8 @@ Public Class mFrmMT2124
         With gFrmプリント範囲
             sub集計明細_共通項目作成()
 
-            .CntFP.mcntFPintPbar(C_バラ) = 2
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 2
+            .CntFP.cntsubFP_Disp(6)
 
             With gFrm集計明細
                 .gPara基本(1).lngFrom = gobj日付管理.mintStart週日付
@@ -2390,8 +2390,8 @@ Public Class mFrmMT2124
                 mdecRec_Cnt = mdecRec_Cnt + .gudtOutTable_1.Rows.Count  '総件数
             End With
             Call subdtbData_To_dtbMain_Syori()
-            .CntFP.mcntFPintPbar(C_バラ) = 3
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 3
+            .CntFP.cntsubFP_Disp(6)
 
         End With
     End Sub
@@ -2425,7 +2425,7 @@ Public Class mFrmMT2124
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1 ' 「PDFファイル書込中・・・・・・・」
                     End If
                 End With
-                gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
             Case 1        '中止
                 With gobjCommDB
@@ -2433,21 +2433,21 @@ Public Class mFrmMT2124
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
             Case 2        '前指定のファイル無し
                 With gobjCommDB
                     If .FncGET_MSG(23, 23) = True Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
             Case Else     'エラー処理
                 With gobjCommDB
                     If .FncGET_MSG(20, 20) = True Then
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
                 End With
-                gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+                gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
         End Select
 
         Return intFileFlag
@@ -2466,17 +2466,16 @@ Public Class mFrmMT2124
 
         With gFrmプリント範囲
             ' Progress runs in four steps: 1 here, 2 before the aggregation query, 3 after
-            ' merging, and 4 after sorting. C_基本 and C_バラ are used only as slots 0 and 1 of the
-            ' bar.
-            .CntFP.mcntFPintPbar(C_基本) = 4
-            .CntFP.mcntFPintPbar(C_バラ) = 1
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            ' merging, and 4 after sorting.
+            .CntFP.mcntFPintPbar(0) = 4
+            .CntFP.mcntFPintPbar(1) = 1
+            .CntFP.cntsubFP_Disp(6)
             With gobjCommDB
                 If .FncGET_MSG(37, 37) = True Then
                     gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                 End If
             End With
-            gFrmプリント範囲.CntFP.cntsubFP_Disp(C_F印刷)
+            gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
 
             ' The check boxes are read once per run. subRowData_Syori uses these two flags for
             ' every merged record.
@@ -2560,8 +2559,8 @@ Public Class mFrmMT2124
                     Call sub期間ﾃﾞｰﾀ取得()
             End Select
 
-            .CntFP.mcntFPintPbar(C_バラ) = 4
-            .CntFP.cntsubFP_Disp(C_F即印刷)
+            .CntFP.mcntFPintPbar(1) = 4
+            .CntFP.cntsubFP_Disp(6)
 
             'ソートし直し
             dvDef = gdtbMain.DefaultView
@@ -2581,7 +2580,7 @@ Public Class mFrmMT2124
             ' before, so anything still holding it sees no rows.
             gdtbMain = dtbSort_WK
             .CntFP.mcntFPstrMsg = ""                             '処理中メッセージ消去
-            .CntFP.cntsubFP_Disp(C_F印刷)
+            .CntFP.cntsubFP_Disp(5)
 
             ' Message 15 is shown, and focus goes to the store box if it is enabled, otherwise to
             ' the date box.
@@ -2597,8 +2596,8 @@ Public Class mFrmMT2124
                 Else
                     .txt日付From.Focus()
                 End If
-                .CntFP.mcntFPintPbar(C_バラ) = 0
-                .CntFP.cntsubFP_Disp(C_F即印刷)
+                .CntFP.mcntFPintPbar(1) = 0
+                .CntFP.cntsubFP_Disp(6)
             End If
         End With 'gFrmプリント範囲
     End Sub
