@@ -322,10 +322,9 @@ Public Class mFrmMT2124
             .CntHP.mcntHP_NAME(7) = "担当者:"
             .CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "####0")
 
-            ' A non-blank printer name in the screen definition replaces the staff code shown in
-            ' header slot 11.
+            ' A non-blank printer name in the screen definition is shown in header slot 11.
             If Len(mXml画面定義.Xmlプリンター.Trim) > 0 Then
-                .CntHP.mcntHP_NAME(C_担当者) = mXml画面定義.Xmlプリンター
+                .CntHP.mcntHP_NAME(11) = mXml画面定義.Xmlプリンター
             End If
             .CntHP.mcntHP_Disp()
 
@@ -404,11 +403,11 @@ Public Class mFrmMT2124
             ' Setting 99999 processes all stores, so both per-store and all-store output are
             ' ticked. A fixed store ticks only per-store output.
             If gintIni処理店舗 = 99999 Then
-                .gudtチェックボックス項目Data(C_店舗).mblnchkNm1_Chk = True
-                .gudtチェックボックス項目Data(C_店舗).mblnchkNm2_Chk = True
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm1_Chk = True
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm2_Chk = True
             Else
-                .gudtチェックボックス項目Data(C_店舗).mblnchkNm1_Chk = True
-                .gudtチェックボックス項目Data(C_店舗).mblnchkNm2_Chk = False
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm1_Chk = True
+                .gudtチェックボックス項目Data(C_チェック1).mblnchkNm2_Chk = False
             End If
 
             .gudtラジオボックス項目Data(C_ラジオ1).mblnchkNm1_Chk = True
@@ -426,33 +425,32 @@ Public Class mFrmMT2124
 
     Private Sub subCommand_処理()
         With gFrmプリント範囲
-            ' Index C_年月 (2) here is the second radio group, the period selection; the first
-            ' command-line field only applies when that group's flag is 1.
-            If .gudtラジオボックス項目Data(C_年月).mintFlag = C_ラジオ1 Then
+            ' The first command-line field only applies when the period group's flag is 1.
+            If .gudtラジオボックス項目Data(C_ラジオ2).mintFlag = 1 Then
                 '帳票明細区分 F6=1 部門別    F6=2 分類別
                 If gudtCommandData(1).mstrConnand = Nothing Then
-                    .gudtラジオボックス項目Data(C_年月).mblnchkNm6_Chk = True
+                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = True
                 ElseIf Not IsNumeric(gudtCommandData(1).mstrConnand) Then
-                    .gudtラジオボックス項目Data(C_年月).mblnchkNm6_Chk = True
+                    .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = True
                 Else
                     If CInt(gudtCommandData(1).mstrConnand) = 0 Then
-                        .gudtラジオボックス項目Data(C_年月).mblnchkNm6_Chk = True
+                        .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = True
                     Else
                         Select Case CInt(gudtCommandData(1).mstrConnand)
                             Case 1
-                                .gudtラジオボックス項目Data(C_年月).mblnchkNm1_Chk = True
+                                .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm1_Chk = True
                             Case 2
-                                .gudtラジオボックス項目Data(C_年月).mblnchkNm2_Chk = True
+                                .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm2_Chk = True
                             Case 3
-                                .gudtラジオボックス項目Data(C_年月).mblnchkNm3_Chk = True
+                                .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm3_Chk = True
                             Case 4
-                                .gudtラジオボックス項目Data(C_年月).mblnchkNm4_Chk = True
+                                .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm4_Chk = True
                             Case 5
-                                .gudtラジオボックス項目Data(C_年月).mblnchkNm5_Chk = True
+                                .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm5_Chk = True
                             Case 6
-                                .gudtラジオボックス項目Data(C_年月).mblnchkNm6_Chk = True
+                                .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = True
                             Case Else
-                                .gudtラジオボックス項目Data(C_年月).mblnchkNm6_Chk = True
+                                .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm6_Chk = True
                         End Select
                     End If
                 End If
@@ -2072,7 +2070,7 @@ Public Class mFrmMT2124
                 With gobjCommDB
                     ' Message 17 is shown both for an input error and when no store output box is
                     ' ticked; either case stops the run.
-                    If .FncGET_MSG(C_F設定, C_F設定) = True Then
+                    If .FncGET_MSG(17, 17) = True Then
                         ' ｴﾗｰが有る場合は処理しない
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
@@ -2084,7 +2082,7 @@ Public Class mFrmMT2124
             ElseIf .chk1_1.Checked = False And .chk1_2.Checked = False Then
                 With gobjCommDB
                     'プリント店舗処理が設定されていない
-                    If .FncGET_MSG(C_F設定, C_F設定) = True Then
+                    If .FncGET_MSG(17, 17) = True Then
                         '設定してください。
                         gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
                     End If
@@ -2163,7 +2161,7 @@ Public Class mFrmMT2124
 
             'データ取得カラム
             .gPara取得(26).blnGetFlag = True                    'True:取得, False:取得しない
-            .gPara明細(C_店舗).blnGetFlag = True                    'True:取得, False:取得しない
+            .gPara明細(1).blnGetFlag = True                    'True:取得, False:取得しない
             .gPara明細(4).blnGetFlag = True                    'True:取得, False:取得しない
 
 
@@ -2256,13 +2254,13 @@ Public Class mFrmMT2124
             End If
 
 
-            ' The product range goes into gPara基本 slot 10 (C_得意先), not slot 9.
+            ' The product range goes into gPara基本 slot 10, not slot 9.
             If gudt項目Data(C_商品).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt商品From.Text) = 0 And CLng(gFrmプリント範囲.txt商品To.Text) >= 9999999999999 Then
                 Else
-                    .gPara基本(C_得意先).blnWhereFlag = True
-                    .gPara基本(C_得意先).lngFrom = CLng(gFrmプリント範囲.txt商品From.Text)
-                    .gPara基本(C_得意先).lngTo = CLng(gFrmプリント範囲.txt商品To.Text)
+                    .gPara基本(10).blnWhereFlag = True
+                    .gPara基本(10).lngFrom = CLng(gFrmプリント範囲.txt商品From.Text)
+                    .gPara基本(10).lngTo = CLng(gFrmプリント範囲.txt商品To.Text)
                 End If
             End If
 
@@ -2275,13 +2273,13 @@ Public Class mFrmMT2124
                 End If
             End If
 
-            ' The customer range goes into gPara基本 slot 12 (C_クラス).
+            ' The customer range goes into gPara基本 slot 12.
             If gudt項目Data(C_得意先).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txt得意先From.Text) = 0 And CLng(gFrmプリント範囲.txt得意先To.Text) >= 9999999999999 Then
                 Else
-                    .gPara基本(C_クラス).blnWhereFlag = True
-                    .gPara基本(C_クラス).lngFrom = CLng(gFrmプリント範囲.txt得意先From.Text)
-                    .gPara基本(C_クラス).lngTo = CLng(gFrmプリント範囲.txt得意先To.Text)
+                    .gPara基本(12).blnWhereFlag = True
+                    .gPara基本(12).lngFrom = CLng(gFrmプリント範囲.txt得意先From.Text)
+                    .gPara基本(12).lngTo = CLng(gFrmプリント範囲.txt得意先To.Text)
                 End If
             End If
 
@@ -2294,14 +2292,13 @@ Public Class mFrmMT2124
                 End If
             End If
 
-            ' The report range goes into slot 15 (C_レジ), and the register range below into slot
-            ' 20.
+            ' The report range goes into slot 15, and the register range below into slot 20.
             If gudt項目Data(C_レポート).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtレポートFrom.Text) = 0 And CLng(gFrmプリント範囲.txtレポートTo.Text) >= 9999 Then
                 Else
-                    .gPara基本(C_レジ).blnWhereFlag = True
-                    .gPara基本(C_レジ).lngFrom = CLng(gFrmプリント範囲.txtレポートFrom.Text)
-                    .gPara基本(C_レジ).lngTo = CLng(gFrmプリント範囲.txtレポートTo.Text)
+                    .gPara基本(15).blnWhereFlag = True
+                    .gPara基本(15).lngFrom = CLng(gFrmプリント範囲.txtレポートFrom.Text)
+                    .gPara基本(15).lngTo = CLng(gFrmプリント範囲.txtレポートTo.Text)
 
                 End If
             End If
@@ -2503,10 +2500,9 @@ Public Class mFrmMT2124
             If gudt項目Data(0).mintFlag = 1 Then
                 gobjTanto.mintKAISYA = gintIni会社
                 If gintIni処理店舗 = 99999 Then
-                    ' The constants are used only for their values 10 and 11. With either store
-                    ' flag, stores come from the selection form's ticked list; otherwise a From/To
-                    ' range is used.
-                    If gudt項目Data(C_店舗).mintFlag = C_得意先 Or gudt項目Data(C_店舗).mintFlag = C_担当者 Then
+                    ' With store flag 10 or 11, stores come from the selection form's ticked list;
+                    ' otherwise a From/To range is used.
+                    If gudt項目Data(C_店舗).mintFlag = 10 Or gudt項目Data(C_店舗).mintFlag = 11 Then
                         intR = .gFrm店舗選択.mintTenpo_Max
                         ' The list starts with 0 so the IN clause stays valid when no store is
                         ' ticked. Example: stores 3 and 7 ticked gives " IN ( 0 ,3,7 ) ".
@@ -2587,7 +2583,7 @@ Public Class mFrmMT2124
             If mdecRec_Cnt = 0 Then
                 'データがありません。
                 With gobjCommDB
-                    If .FncGET_MSG(C_レジ, C_レジ) = True Then
+                    If .FncGET_MSG(15, 15) = True Then
                         MsgBox(.mstrMsg_1) 'データがありません。
                     End If
                 End With
