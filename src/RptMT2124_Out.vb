@@ -22,17 +22,12 @@ Public Class RptMT2124_Out
     ''' row of each store is always shaded.
     ''' </summary>
     Dim i As Integer = 1
-    Dim mintGyo As Integer
-    Dim mintDataMax As Integer
     ''' <summary>
     ''' Evaluated when the instance is constructed, before InitializeReport runs, so gdtbMain must
     ''' already hold every row to print. Rows added after New are never fetched, and if gdtbMain is
     ''' Nothing the constructor throws NullReferenceException.
     ''' </summary>
     Dim mintDitailMax As Integer = gdtbMain.Rows.Count
-    Dim mintMaxPage As Integer
-    Dim mintPage As Integer
-    Dim mbln1LinePrint As Boolean
     Dim mintTenpo As Integer
     '現在処理中のデータ行
     Dim mRow_Main As DataRow
@@ -136,9 +131,6 @@ Public Class RptMT2124_Out
 
         ' Starts shading from 0, so the first detail row of the report is shaded.
         i = 0
-        mintPage = 0
-        mintGyo = 0
-        mbln1LinePrint = True
 
         ' Set once here. FetchData never changes them, so every page shows the same program id,
         ' version, sequence and print time.
@@ -158,8 +150,6 @@ Public Class RptMT2124_Out
     ''' fields from row mintI and then advances mintI.
     ''' </summary>
     Private Sub RptMT2124_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
-        Dim intMainColCnt As Integer = gdtbMain.Columns.Count
-        Dim intGyo As Integer = 0
         '値がある場合
         If mintI <= mintDitailMax - 1 Then
 
@@ -520,7 +510,6 @@ Public Class RptMT2124_Out
     ''' by its mintIndex. The last loop prints the chosen period option.
     ''' </summary>
     Private Sub sub検索条件設定処理()
-        Dim intIndex As Integer = 0
         Dim intCount As Integer = 0
         ' This local i hides the class field i. The loops here therefore do not disturb the row
         ' shading counter used by Detail_Format.
@@ -657,7 +646,6 @@ Public Class RptMT2124_Out
             End With
         Next i
 
-        Dim intColons As Integer = 0
         ' The loop runs by item position, but the label set used depends on mintIndex, not on j.
         For j = 1 To 15
             With gFrmプリント範囲

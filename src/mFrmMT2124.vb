@@ -130,7 +130,6 @@ Public Class mFrmMT2124
     End Sub
 
     Private Sub mFrmMT2124_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim intI As Integer
         '
         'プログラムパス取得
         gstrAPL_PATH = System.Windows.Forms.Application.StartupPath
@@ -852,8 +851,6 @@ Public Class mFrmMT2124
     End Sub
 
     Public Sub sub4半期ﾃﾞｰﾀ取得()
-        Dim intI As Integer
-        Dim intR As Integer
 
         With gFrmプリント範囲
             sub集計明細_共通項目作成()
@@ -886,7 +883,6 @@ Public Class mFrmMT2124
     '*****************************************************************************
 
     Private Sub subＣＳＶ書出処理()
-        Dim strFileName As String
         Dim intFileFlag As Integer
 
         'CSVファイル出力確認
@@ -912,7 +908,6 @@ Public Class mFrmMT2124
         gobjCommDB.mstrCSV_Write_Filter = "CSVファイル(*.csv)|*.CSV"            'CSV書き込み拡張子
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"                             'CSV書き込み拡張子チェック用
         gobjCommDB.pfcCSV_Write_Main()                                          'CSV書き込み
-        strFileName = gobjCommDB.mstrCSV_Write_File_Name
         intFileFlag = gobjCommDB.mintCSV_Write_Status
 
         Select Case intFileFlag
@@ -2098,8 +2093,6 @@ Public Class mFrmMT2124
     End Function
 
     Public Sub sub年次ﾃﾞｰﾀ取得()
-        Dim intI As Integer
-        Dim intR As Integer
 
         With gFrmプリント範囲
             sub集計明細_共通項目作成()
@@ -2121,8 +2114,6 @@ Public Class mFrmMT2124
     End Sub
 
     Public Sub sub日次ﾃﾞｰﾀ取得()
-        Dim intI As Integer
-        Dim intR As Integer
 
         With gFrmプリント範囲
             sub集計明細_共通項目作成()
@@ -2317,8 +2308,6 @@ Public Class mFrmMT2124
 
 
     Public Sub sub月次ﾃﾞｰﾀ取得()
-        Dim intI As Integer
-        Dim intR As Integer
 
         With gFrmプリント範囲
             sub集計明細_共通項目作成()
@@ -2344,8 +2333,6 @@ Public Class mFrmMT2124
 
 
     Public Sub sub期間ﾃﾞｰﾀ取得()
-        Dim intI As Integer
-        Dim intR As Integer
 
         With gFrmプリント範囲
             sub集計明細_共通項目作成()
@@ -2370,8 +2357,6 @@ Public Class mFrmMT2124
     End Sub
 
     Public Sub sub週ﾃﾞｰﾀ取得()
-        Dim intI As Integer
-        Dim intR As Integer
 
         With gFrmプリント範囲
             sub集計明細_共通項目作成()
@@ -2401,7 +2386,6 @@ Public Class mFrmMT2124
     '*****************************************************************************
 
     Private Function subPDFFile_Out() As Integer
-        Dim strFileName As String
         Dim intFileFlag As Integer
 
         gobjCommDB.mstrCSV_Write_Title = Replace(gHeaderTitle, "　", "") & "ＰＤＦ書出し"        'PDF書き込みタイトル
@@ -2412,7 +2396,6 @@ Public Class mFrmMT2124
         gobjCommDB.mstrCSV_Write_Filter = "PDFファイル(*.pdf)|*.PDF"            'PDF書き込み拡張子
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"                            'PDF書き込み拡張子チェック用
         gobjCommDB.pfcCSV_Write_Main()                                          'PDF書きこみメイン
-        strFileName = gobjCommDB.mstrCSV_Write_File_Name
         intFileFlag = gobjCommDB.mintCSV_Write_Status
 
         Select Case intFileFlag
@@ -2604,8 +2587,6 @@ Public Class mFrmMT2124
     ''' </summary>
     Private Sub subGetSnameNM()
 
-        Dim intI As Integer         'ループカウンタ
-        Dim strW As String = ""     'ワーク
         Dim keys(1) As DataColumn
         'キー設定 
         keys(0) = gdtbSname.Columns.Add("MAIN", GetType(Integer))
