@@ -149,7 +149,7 @@ Public Class RptMT2124_Out
     ''' Called once per row until EOF is set. Each call fills the title, store, staff and slot
     ''' fields from row mintI and then advances mintI.
     ''' </summary>
-    Private Sub RptMT2124_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
+    Private Sub RptMT2124_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
         '値がある場合
         If mintI <= mintDitailMax - 1 Then
 

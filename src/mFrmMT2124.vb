@@ -218,7 +218,7 @@ Public Class mFrmMT2124
         gintIni端末 = gobjCommDB.Xml初期設定.Xml端末
         gstrIni端末名称 = gobjCommDB.Xml初期設定.Xml端末名称
         glngIni担当者 = gobjCommDB.Xml初期設定.Xml担当者
-        gintInt複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
+        gintIni複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
         gstrIniオラクル = gobjCommDB.Xml初期設定.Xmlオラクル
 
         gstrIniCSV_READ_PATH = gobjCommDB.Xml初期設定.XmlCSV_READ_PATH
@@ -278,7 +278,7 @@ Public Class mFrmMT2124
             gFrmプリント範囲.txt年月From.SelectAll()
         End If
     End Sub
-    Private Sub FrmMT2124_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub mFrmMT2124_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         ' Under Mono, Shown is raised even after Load has closed the form.
         If gFrmプリント範囲 Is Nothing Then
             Exit Sub
